@@ -13,9 +13,9 @@ Public Class Form1
 
             Advanced.SetValue("EnableStartMenu", ids, RegistryValueKind.DWord)
             System.Threading.Thread.Sleep(300)
-            ' Explorer is killed and restarted so the new value applies at once. Shell does not
-            ' wait, so the pauses are the only ordering between steps.
-            Shell("cmd /c taskkill /f /im explorer.exe", AppWinStyle.MinimizedFocus)
+            ' Explorer is killed and restarted so the new value applies at once. Shell waits for
+            ' the kill to end, so the restart never runs before it.
+            Shell("cmd /c taskkill /f /im explorer.exe", AppWinStyle.MinimizedFocus, True)
             System.Threading.Thread.Sleep(300)
             Shell("cmd /c start explorer.exe", AppWinStyle.MinimizedFocus)
 
@@ -25,6 +25,10 @@ Public Class Form1
 
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return ex.Message
+
+        Finally
+
+            If Advanced IsNot Nothing Then Advanced.Close()
 
         End Try
 
@@ -45,13 +49,14 @@ Public Class Form1
             Advanced = Advanced.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\Advanced")
 
             keyvalue = Advanced.GetValue("EnableStartMenu")
+            Advanced.Close()
 
             ' Values other than 1 or 0 leave both buttons unchecked.
             If keyvalue = 1 Then
 
                 RadioButton1.Checked = True
 
-            ElseIf keyvalue = 0 Then
+            ElseIf keyvalue IsNot Nothing AndAlso keyvalue = 0 Then
                 RadioButton2.Checked = True
             End If
 
