@@ -72,11 +72,11 @@ Public Class Form1
     ''' Bound to MouseClick rather than CheckedChanged, so setting Checked in Form1_Load never
     ''' rewrites the value or restarts Explorer.
     ''' </summary>
-    Private Sub RadioButton1_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton1.MouseClick
+    Private Sub RadioButton1_MouseClick(sender As Object, e As EventArgs) Handles RadioButton1.MouseClick
         ChecksStart(1)
     End Sub
 
-    Private Sub RadioButton2_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton2.MouseClick
+    Private Sub RadioButton2_MouseClick(sender As Object, e As EventArgs) Handles RadioButton2.MouseClick
         ChecksStart(0)
     End Sub
 End Class
