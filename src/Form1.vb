@@ -3,7 +3,7 @@ Imports Microsoft.Win32
 
 Public Class Form1
 
-    Public Shared Function ChecksStart(ids As String) As String
+    Public Shared Function ChecksStart(value As String) As String
 
         Dim Advanced As RegistryKey
 
@@ -11,7 +11,7 @@ Public Class Form1
 
         Try
 
-            Advanced.SetValue("EnableStartMenu", ids, RegistryValueKind.DWord)
+            Advanced.SetValue("EnableStartMenu", value, RegistryValueKind.DWord)
             System.Threading.Thread.Sleep(300)
             ' Explorer is killed and restarted so the new value applies at once. Shell waits for
             ' the kill to end, so the restart never runs before it.
