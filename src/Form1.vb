@@ -3,7 +3,7 @@ Imports Microsoft.Win32
 
 Public Class Form1
 
-    Public Shared Function ChecksStart(value As String) As String
+    Public Shared Function ChangeStart(value As String) As String
 
         Dim Advanced As RegistryKey
 
@@ -73,10 +73,10 @@ Public Class Form1
     ''' rewrites the value or restarts Explorer.
     ''' </summary>
     Private Sub RadioButton1_MouseClick(sender As Object, e As EventArgs) Handles RadioButton1.MouseClick
-        ChecksStart(1)
+        ChangeStart(1)
     End Sub
 
     Private Sub RadioButton2_MouseClick(sender As Object, e As EventArgs) Handles RadioButton2.MouseClick
-        ChecksStart(0)
+        ChangeStart(0)
     End Sub
 End Class

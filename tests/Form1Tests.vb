@@ -94,7 +94,7 @@ Public Class Form1Tests
     Public Sub ChecksStart_WithTheKeyMissing_ReturnsAndShowsTheError()
         Registry.CurrentUser.DeleteSubKeyTree(Advanced, False)
         Dim result As String = Nothing
-        Assert.Equal("Error", BoxCaption(Sub() result = Form1.ChecksStart("1")))
+        Assert.Equal("Error", BoxCaption(Sub() result = Form1.ChangeStart("1")))
         Assert.StartsWith("Object reference not set", result)
     End Sub
 End Class
