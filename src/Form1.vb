@@ -44,9 +44,7 @@ Public Class Form1
 
         Try
 
-            Advanced = Registry.CurrentUser
-
-            Advanced = Advanced.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\Advanced")
+            Advanced = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\Advanced")
 
             keyvalue = Advanced.GetValue("EnableStartMenu")
             Advanced.Close()
