@@ -12,11 +12,11 @@ Public Class Form1
         Try
 
             Advanced.SetValue("EnableStartMenu", value, RegistryValueKind.DWord)
-            System.Threading.Thread.Sleep(300)
+            Thread.Sleep(300)
             ' Explorer is killed and restarted so the new value applies at once. Shell waits for
             ' the kill to end, so the restart never runs before it.
             Shell("cmd /c taskkill /f /im explorer.exe", AppWinStyle.MinimizedFocus, True)
-            System.Threading.Thread.Sleep(300)
+            Thread.Sleep(300)
             Shell("cmd /c start explorer.exe", AppWinStyle.MinimizedFocus)
 
             MessageBox.Show("Successful!", "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
